@@ -13,7 +13,7 @@ Partial Public Class Form1
             ' With Option Strict Off, the text is converted to the number implicitly. A reply that
             ' is not numeric throws, and the catch below makes the function return False.
             dblWave = SendAndReadAndWrite("METER: POW1:WAVE ?", 0, 5).Replace(vbCrLf, "").Replace(">", "").Replace("nm", "") 'Return the Channel 1 wavelength of the optical power meter 返回光功率计通道1波长
-            cboUnit.Text = SendAndReadAndWrite("METER:POW1:UNIT ?", 0, 5).replace(">", "") 'Return to the first channel measurement unit optical power meter  返回光功率计第一通道测量单位
+            cboUnit.Text = SendAndReadAndWrite("METER:POW1:UNIT ?", 0, 5).replace(">", "").Replace(vbCrLf, "") 'Return to the first channel measurement unit optical power meter  返回光功率计第一通道测量单位
             ' Replace removes every lowercase "m", so "mW" becomes "W".
             If cboUnit.Text.Contains("mW") Then 'If mwdbm unit  如果单位含有mW...
                 cboUnit.Text = cboUnit.Text.Replace("m", "")
@@ -95,7 +95,7 @@ Partial Public Class Form1
         End If
         Return True
     End Function
-    Private Sub txtLaserWL_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLaserWL.TextChanged
+    Private Sub txtLaserWL_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLaserWL.TextChanged, txtRef.TextChanged
         ' Red marks a value edited on the form.
         sender.ForeColor = Color.Red
     End Sub
@@ -387,7 +387,7 @@ Partial Public Class Form1
     'Error causes the operation of      错误引起的操作
     Public Sub ErrorToSet()
         Try
-            MINMAXMODEON.Text = "MinMaxModeon"
+            MINMAXMODEON.Text = "MinMaxModeOn"
             ShieldControl()
             btnRef.Enabled = False 
             btnDisptoRef.Enabled = False 

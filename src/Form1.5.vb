@@ -143,7 +143,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub txtAvg_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAvg.TextChanged
+    Private Sub txtAvg_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAvg.TextChanged, txtMode1AVG.TextChanged, txtMode2AVG.TextChanged
         ' Red marks a value that has been typed but not yet sent. It turns blue once the meter
         ' echoes it back.
         sender.ForeColor = Color.Red
