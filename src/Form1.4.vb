@@ -293,7 +293,7 @@ GetPower1:
             Else
 
 
-                If strtemp < PMMin.Text.Replace(strMinmaxstr, "") Or PMMin.Text = "0" Then
+                If Double.Parse(strtemp.Replace(strMinmaxstr, "")) < Double.Parse(PMMin.Text.Replace(strMinmaxstr, "")) Or PMMin.Text = "0" Then
 
                     PMMin.Text = Format(Double.Parse(strtemp.Replace(strMinmaxstr, "")), "F3") & strMinmaxstr
                     ' The spread is shown as maximum minus minimum in dB, e.g. -3.000 and -10.000
@@ -303,7 +303,7 @@ GetPower1:
                 End If
 
 
-                If strtemp > PMMax.Text.Replace(strMinmaxstr, "") Or PMMax.Text = "0" Then
+                If Double.Parse(strtemp.Replace(strMinmaxstr, "")) > Double.Parse(PMMax.Text.Replace(strMinmaxstr, "")) Or PMMax.Text = "0" Then
                     PMMax.Text = Format(Double.Parse(strtemp.Replace(strMinmaxstr, "")), "F3") & strMinmaxstr
                     TempPM.Text = Format(Double.Parse(PMMax.Text.Replace(strMinmaxstr, "") - PMMin.Text.Replace(strMinmaxstr, "")), "F3") & "dB"
 

@@ -36,8 +36,8 @@ Public Class MeterLink
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ' The stand-in ends when socat closes its input
-        prc.Kill()
+        ' TERM lets socat remove its link; the stand-in ends when socat closes its input
+        Process.Start("kill", prc.Id.ToString()).WaitForExit()
         prc.WaitForExit()
         Kit.WaitFor(Function() Not File.Exists(strLink), 2000)
     End Sub
