@@ -107,7 +107,7 @@ Public Module Kit
         blnOK = False
         Dim frm As New Form1
         frm.Show()
-        Pump(300)
+        bwait(300)
         Return frm
     End Function
 
@@ -118,17 +118,9 @@ Public Module Kit
         Dim frm As Form1 = NewForm()
         frm.cboComPort.Text = strPort
         frm.btnConnect.PerformClick()
-        Pump(200)
+        bwait(200)
         Return frm
     End Function
-
-    Public Sub Pump(ByVal intMs As Integer)
-        Dim dtEnd As DateTime = Now.AddMilliseconds(intMs)
-        While Now < dtEnd
-            Application.DoEvents()
-            Threading.Thread.Sleep(5)
-        End While
-    End Sub
 
     Public Function WaitFor(ByVal fnDone As Func(Of Boolean), ByVal intMs As Integer) As Boolean
         Dim dtEnd As DateTime = Now.AddMilliseconds(intMs)
@@ -180,7 +172,7 @@ Public Module Kit
     Public Sub CloseForm(ByVal frm As Form1)
         If rsPort.IsOpenPort() Then rsPort.ClosePort()
         frm.Close()
-        Pump(100)
+        bwait(100)
     End Sub
 
 End Module

@@ -56,7 +56,7 @@ Public Class MeasureTests
             frm.btnZero1.PerformClick()
         End Using
         Assert.True(Sent("METER:POW1:ZERO"))
-        Pump(500)
+        bwait(500)
         Assert.Contains("●", frm.btnZero1.Text)
         Assert.False(frm.btnReadPower.Enabled)
         Assert.True(WaitFor(Function() frm.btnZero1.Text = "Zero" And frm.btnReadPower.Enabled, 11000))

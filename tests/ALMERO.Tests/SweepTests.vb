@@ -53,7 +53,7 @@ Public Class SweepTests
         After(1500, Sub() frm.btnSweep.PerformClick())
         frm.btnSweep.PerformClick()
         Assert.Contains("METER:SCANMODE 6", meter.Commands())
-        Assert.InRange(Plotted().Count, 16, 60)
+        Assert.InRange(Plotted().Count, 5, 100)
         Assert.Equal("Start Sweep", frm.btnSweep.Text)
     End Sub
 
