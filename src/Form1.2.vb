@@ -23,7 +23,7 @@ Partial Public Class Form1
         myLine(4) = myPane.AddCurve("", v5List, Color.GreenYellow, SymbolType.Circle)
         myLine(5) = myPane.AddCurve("", v6List, Color.Honeydew, SymbolType.Circle)
         myLine(6) = myPane.AddCurve("", v7list, Color.HotPink, SymbolType.Circle)
-        myLine(7) = myPane.AddCurve("", v8list, Color.Orange, SymbolType.Circle)
+        myLine(7) = myPane.AddCurve("", v8list, Color.Purple, SymbolType.Circle)
         myLine(8) = myPane.AddCurve("", v9list, Color.IndianRed, SymbolType.Circle)
         myLine(9) = myPane.AddCurve("", v10list, Color.Indigo, SymbolType.Circle)
         myLine(10) = myPane.AddCurve("", v11List, Color.Ivory, SymbolType.Circle)
@@ -80,9 +80,10 @@ Partial Public Class Form1
             regKey = Registry.CurrentUser.OpenSubKey("Software\GalviRix\U_0604", True)
             If regKey Is Nothing Then
                 regKey = Registry.CurrentUser.OpenSubKey("Software", True)
-                regKey.CreateSubKey("GalviRix")
+                regKey.CreateSubKey("GalviRix").Close()
+                regKey.Close()
                 regKey = Registry.CurrentUser.OpenSubKey("Software\GalviRix", True)
-                regKey.CreateSubKey("U_0604")
+                regKey.CreateSubKey("U_0604").Close()
                 regKey.Close()
                 regKey = Registry.CurrentUser.OpenSubKey("Software\GalviRix\U_0604", True)
             Else
@@ -95,10 +96,9 @@ Partial Public Class Form1
             If blnOK = True Then
             Else
                 Dim args1 As Object = New Object, args2 As New EventArgs
-                ' With no ports listed, index 0 is out of range and the exception goes to the
-                ' Catch below.
+                ' With no ports listed, the box stays empty and startup goes on.
                 If strComPort = "None" Or strComPort = "" Then
-                    cboComPort.SelectedIndex = 0
+                    If cboComPort.Items.Count > 0 Then cboComPort.SelectedIndex = 0
                 Else
                     cboComPort.Text = strComPort
                 End If
@@ -212,7 +212,7 @@ Partial Public Class Form1
             If Not (cboComPort.Text = "None") And Not (cboComPort.Text = "") Then
                 ' An empty or negative rate falls back to 115200. Zero is passed on, and
                 ' non-numeric text throws, so the Catch returns False.
-                If cboBaudRate.Text = "" Or CDbl(cboBaudRate.Text) < 0 Then
+                If cboBaudRate.Text = "" OrElse CDbl(cboBaudRate.Text) < 0 Then
                     cboBaudRate.Text = "115200"
                 End If
                 rsPort.SetPort(cboComPort.Text, CInt(cboBaudRate.Text))

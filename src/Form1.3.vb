@@ -130,8 +130,8 @@ Partial Public Class Form1
                 If CheckBox1.Checked Then
                     Try
                         Dim blnA As Boolean = True, strA As String = "", str As String = ""
-                        ' "hh" is the 12-hour clock hour.
-                        strFData = strPathDataPower & str & "-" & Now.ToString("yyyy-MM-dd-hh.mm.ss") & ".csv"
+                        ' "HH" is the 24-hour clock hour, so morning and afternoon runs differ.
+                        strFData = strPathDataPower & str & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
                         If Not Directory.Exists(strPathDatas) Then
                             Directory.CreateDirectory(strPathDatas)
                         End If
@@ -148,7 +148,8 @@ Partial Public Class Form1
                         sfsXML.Close()
                         sswXML = New StreamWriter(strFData)
                         ' AutoFlush is only read here, not set. Lines stay buffered in the writer
-                        ' until it is closed on the tick after repeat mode is switched off.
+                        ' until it is closed on the tick after repeat mode is switched off, or by
+                        ' ErrorToSet or closing the form.
                         blnA = sswXML.AutoFlush
                         strA = "Time,Power(dBm)"
                         sswXML.WriteLine(strA)
@@ -252,9 +253,9 @@ Partial Public Class Form1
                     ' not written.
                     If strPowerAll.Contains("dBm") Then 
                         ' The Date is turned into text in the current culture's format, and the
-                        ' milliseconds are not zero-padded, so 5 ms gives ".5" and 50 ms gives
-                        ' ".50".
-                        Dim strDT As String = dt & "." & dt.Millisecond
+                        ' milliseconds are zero-padded, so 5 ms gives ".005" and 50 ms gives
+                        ' ".050".
+                        Dim strDT As String = dt & "." & dt.Millisecond.ToString("000")
                         If CheckBox1.Checked Then
                             Try
                                 sswXML.WriteLine(strDT & "," & str)
@@ -397,6 +398,8 @@ Partial Public Class Form1
             cboUnit.Enabled = False 
             btnSetUnit.Enabled = False 
             timerGetPower.Enabled = False 
+            ' The log is closed with its timer, so no later tick is needed to keep its rows
+            If sswXML IsNot Nothing Then sswXML.Close()
             ' Both timers are stopped so no tick touches the port after it is closed below.
             timerProDatas.Enabled = False 
             blnJudge = False 

@@ -64,7 +64,7 @@ Partial Public Class Form1
             myLine(4) = myPane.AddCurve("", v5List, Color.GreenYellow, ZedGraph.SymbolType.Circle)
             myLine(5) = myPane.AddCurve("", v6List, Color.Honeydew, ZedGraph.SymbolType.Circle)
             myLine(6) = myPane.AddCurve("", v7list, Color.HotPink, ZedGraph.SymbolType.Square)
-            myLine(7) = myPane.AddCurve("", v8list, Color.Orange, ZedGraph.SymbolType.Square)
+            myLine(7) = myPane.AddCurve("", v8list, Color.Purple, ZedGraph.SymbolType.Square)
 
             ' ChannelsSum must not exceed 8, because only myLine(0) to myLine(7) are created.
             ' Curve 2 is recoloured without a label, curve 3 keeps its defaults, and the others
@@ -374,6 +374,8 @@ Partial Public Class Form1
             SendAndReadAndWrite("METER:SCANMODE 0")
             grbFrom2.Enabled = True
             ActivationControl()
+            ' The click that started the sweep sees the text, leaves its loop and saves
+            Exit Sub
         Else
             If intLanguage = 0 Then
                 btnSweep.Text = "Stop Sweep"
@@ -408,8 +410,8 @@ Partial Public Class Form1
             End If
         End If
 
-        ' The X axis spans the requested point count in eight major steps.
-        myPane.XAxis.Scale.Max = Double.Parse(txtPoint.Text)
+        ' The X axis spans the meter's point count in eight major steps.
+        myPane.XAxis.Scale.Max = intPoints
         myPane.XAxis.Scale.MajorStep = (myPane.XAxis.Scale.Max - myPane.XAxis.Scale.Min) / 8
         Zedgraphcontrol1.AxisChange() '自适应大小
         Zedgraphcontrol1.Invalidate() '重画当前控件
@@ -423,7 +425,7 @@ Partial Public Class Form1
 
 
             Else
-                If lngPointIndex = Val(Me.txtPoint.Text) Then Exit Do
+                If lngPointIndex = intPoints Then Exit Do
             End If
 
             byteAll = byteArray
@@ -522,9 +524,9 @@ Partial Public Class Form1
         Dim blnA As Boolean = True, strLine, strT As String
         strT = ""
         If StrName = "Startup" Then
-            strFData = strPathDataStartup & StrName & "-" & Now.ToString("yyyy-MM-dd-hh.mm.ss") & ".csv"
+            strFData = strPathDataStartup & StrName & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
         Else
-            strFData = strPathDataTrigger & StrName & "-" & Now.ToString("yyyy-MM-dd-hh.mm.ss") & ".csv"
+            strFData = strPathDataTrigger & StrName & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
         End If
         myPane.Title.Text = strFData
 
@@ -565,7 +567,7 @@ Partial Public Class Form1
     Sub SavePowers(ByVal StrPart As String, ByVal dblXPoint() As Double, ByVal dblYPoint() As Double, Optional ByVal StrName As String = "")
         Dim blnA As Boolean = True, strT As String
         strT = ""
-        strFData = strPathDataPower & StrName & "-" & Now.ToString("yyyy-MM-dd-hh.mm.ss") & ".csv"
+        strFData = strPathDataPower & StrName & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
         myPane.Title.Text = strFData
 
         If (Not Directory.Exists(strPathDatas)) Then
@@ -627,6 +629,8 @@ Partial Public Class Form1
             btnSweepOut.Text = "开始扫描"
             btnSweep.Text = "开始扫描"
             chkRepeate.Checked = False
+            ' No tick comes after closing to write out the repeated-reading log
+            If sswXML IsNot Nothing Then sswXML.Close()
         Catch ex As Exception
             If intLanguage = 0 Then
                 MessageBox.Show(ex.ToString & vbNewLine & ex.Message, "Error")

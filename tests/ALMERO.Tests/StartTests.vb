@@ -55,6 +55,14 @@ Public Class StartTests
             frm.btnConnect.PerformClick()
             Assert.False(rsPort.IsOpenPort())
             Assert.Equal("Connect", frm.btnConnect.Text)
+            ' An empty baud rate falls back to 115200
+            Using box As New BoxAnswer()
+                frm.cboBaudRate.Text = ""
+                frm.btnConnect.PerformClick()
+                Assert.Empty(box.Boxes)
+            End Using
+            Assert.Equal("115200", frm.cboBaudRate.Text)
+            Assert.Equal("Disconnect", frm.btnConnect.Text)
         Finally
             CloseForm(frm)
         End Try

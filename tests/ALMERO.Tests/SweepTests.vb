@@ -37,6 +37,11 @@ Public Class SweepTests
         Dim strLines() As String = File.ReadAllLines(strFData)
         Assert.Equal({"Points,Power(dBm)", "1,-20.000", "2,-30.000", "3,-10.000"}, strLines.Take(4))
         Assert.Equal(21, strLines.Length)
+        ' An empty box sweeps the 1000 points that it sends to the meter
+        frm.txtPoint.Text = ""
+        frm.btnSweep.PerformClick()
+        Assert.Equal(1000, Plotted().Count)
+        Assert.Equal("Start Sweep", frm.btnSweep.Text)
     End Sub
 
     <Fact>
@@ -55,6 +60,10 @@ Public Class SweepTests
         Assert.Contains("METER:SCANMODE 6", meter.Commands())
         Assert.InRange(Plotted().Count, 5, 100)
         Assert.Equal("Start Sweep", frm.btnSweep.Text)
+        ' The stop click starts no new scan: only the sweep's own end follows SCAN STOP
+        bwait(300)
+        Dim lstSent As List(Of String) = meter.Commands()
+        Assert.Equal({"METER:SCANMODE 0", "METER:SCANMODE 0"}, lstSent.Skip(lstSent.LastIndexOf("METER:SCAN STOP") + 1))
     End Sub
 
     <Fact>
