@@ -11,7 +11,7 @@ Partial Class Form1
         Me.grbFrom2 = New System.Windows.Forms.GroupBox
         Me.btnLanguage = New System.Windows.Forms.Button
         Me.gbrMinMaxMode = New System.Windows.Forms.GroupBox
-        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.chkSaveLog = New System.Windows.Forms.CheckBox
         Me.btnReadPower = New System.Windows.Forms.Button
         Me.btnDisptoRef = New System.Windows.Forms.Button
         Me.chkRepeate = New System.Windows.Forms.CheckBox
@@ -93,7 +93,7 @@ Partial Class Form1
         Me.Zedfresh = New System.Windows.Forms.Timer(Me.components)
         Me.CboPulse = New System.Windows.Forms.ComboBox
         Me.Label10 = New System.Windows.Forms.Label
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnSetPulse = New System.Windows.Forms.Button
         Me.grbFrom2.SuspendLayout()
         Me.gbrMinMaxMode.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
@@ -143,7 +143,7 @@ Partial Class Form1
         'gbrMinMaxMode
         '
         Me.gbrMinMaxMode.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom), System.Windows.Forms.AnchorStyles)
-        Me.gbrMinMaxMode.Controls.Add(Me.CheckBox1)
+        Me.gbrMinMaxMode.Controls.Add(Me.chkSaveLog)
         Me.gbrMinMaxMode.Controls.Add(Me.btnReadPower)
         Me.gbrMinMaxMode.Controls.Add(Me.btnDisptoRef)
         Me.gbrMinMaxMode.Controls.Add(Me.chkRepeate)
@@ -156,15 +156,15 @@ Partial Class Form1
         Me.gbrMinMaxMode.TabIndex = 77
         Me.gbrMinMaxMode.TabStop = False
         '
-        'CheckBox1
+        'chkSaveLog
         '
-        Me.CheckBox1.AutoSize = True
-        Me.CheckBox1.Location = New System.Drawing.Point(7, 96)
-        Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(48, 16)
-        Me.CheckBox1.TabIndex = 61
-        Me.CheckBox1.Text = "Save"
-        Me.CheckBox1.UseVisualStyleBackColor = True
+        Me.chkSaveLog.AutoSize = True
+        Me.chkSaveLog.Location = New System.Drawing.Point(7, 96)
+        Me.chkSaveLog.Name = "chkSaveLog"
+        Me.chkSaveLog.Size = New System.Drawing.Size(48, 16)
+        Me.chkSaveLog.TabIndex = 61
+        Me.chkSaveLog.Text = "Save"
+        Me.chkSaveLog.UseVisualStyleBackColor = True
         '
         'btnReadPower
         '
@@ -367,7 +367,7 @@ Partial Class Form1
         '
         Me.grbSet.Controls.Add(Me.btnSetWL)
         Me.grbSet.Controls.Add(Me.btnSetAVG)
-        Me.grbSet.Controls.Add(Me.Button1)
+        Me.grbSet.Controls.Add(Me.btnSetPulse)
         Me.grbSet.Controls.Add(Me.btnSetUnit)
         Me.grbSet.Controls.Add(Me.Label10)
         Me.grbSet.Controls.Add(Me.lblComAVG)
@@ -967,14 +967,14 @@ Partial Class Form1
         Me.Label10.Text = "PulseLevel："
         Me.Label10.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
-        'Button1
+        'btnSetPulse
         '
-        Me.Button1.Location = New System.Drawing.Point(159, 108)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(57, 20)
-        Me.Button1.TabIndex = 65
-        Me.Button1.Text = "SetPulseLevel"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnSetPulse.Location = New System.Drawing.Point(159, 108)
+        Me.btnSetPulse.Name = "btnSetPulse"
+        Me.btnSetPulse.Size = New System.Drawing.Size(57, 20)
+        Me.btnSetPulse.TabIndex = 65
+        Me.btnSetPulse.Text = "SetPulseLevel"
+        Me.btnSetPulse.UseVisualStyleBackColor = True
         '
         'Form1
         '

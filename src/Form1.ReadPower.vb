@@ -127,7 +127,7 @@ Partial Public Class Form1
                     btnRef.Enabled = True 
                     btnDisptoRef.Enabled = True 
                 End If
-                If CheckBox1.Checked Then
+                If chkSaveLog.Checked Then
                     Try
                         Dim blnA As Boolean = True, strA As String = "", str As String = ""
                         ' "HH" is the 24-hour clock hour, so morning and afternoon runs differ.
@@ -144,22 +144,22 @@ Partial Public Class Form1
 
                         ' The file is first created empty with shared access. The StreamWriter
                         ' opened on the path then overwrites it from the start.
-                        sfsXML = New FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
-                        sfsXML.Close()
-                        sswXML = New StreamWriter(strFData)
+                        fsPower = New FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
+                        fsPower.Close()
+                        swPower = New StreamWriter(strFData)
                         ' AutoFlush is only read here, not set. Lines stay buffered in the writer
                         ' until it is closed on the tick after repeat mode is switched off, or by
                         ' ErrorToSet or closing the form.
-                        blnA = sswXML.AutoFlush
+                        blnA = swPower.AutoFlush
                         strA = "Time,Power(dBm)"
-                        sswXML.WriteLine(strA)
+                        swPower.WriteLine(strA)
 
                     Catch ex As Exception
 
                     End Try
                 End If
                 System.Threading.Thread.Sleep(50)
-                CheckBox1.Enabled = False
+                chkSaveLog.Enabled = False
                 timerGetPower.Enabled = True
             End If
         Catch ex As Exception
@@ -180,12 +180,12 @@ Partial Public Class Form1
             If chkRepeate.Checked Then 
                 lab3.Text = "P1"
                 intRepeate = 1
-                CheckBox1.Enabled = True
+                chkSaveLog.Enabled = True
             Else
                 ' The log box is unchecked before it is disabled so that a later repeat run does
                 ' not start logging unasked.
-                CheckBox1.Checked = False
-                CheckBox1.Enabled = False
+                chkSaveLog.Checked = False
+                chkSaveLog.Enabled = False
                 intRepeate = 0
             End If
         Catch ex As Exception
@@ -224,8 +224,8 @@ Partial Public Class Form1
         ' This guard stops a tick from starting a new query while the previous one is still
         ' running. It is reset on both the success path and the error path, otherwise polling
         ' would stop for good.
-        If booltimerGetPower = 0 Then
-            booltimerGetPower = 1
+        If intGetPowerBusy = 0 Then
+            intGetPowerBusy = 1
             Try
                 Dim str As String = ""
                 Dim dt As Date
@@ -238,7 +238,7 @@ Partial Public Class Form1
                     btnReadPower.Enabled = True
                     btnZero1.Enabled = True
                     Try
-                        sswXML.Close()
+                        swPower.Close()
                     Catch expp As Exception
                     End Try
                     timerGetPower.Enabled = False
@@ -256,18 +256,18 @@ Partial Public Class Form1
                         ' milliseconds are zero-padded, so 5 ms gives ".005" and 50 ms gives
                         ' ".050".
                         Dim strDT As String = dt & "." & dt.Millisecond.ToString("000")
-                        If CheckBox1.Checked Then
+                        If chkSaveLog.Checked Then
                             Try
-                                sswXML.WriteLine(strDT & "," & str)
+                                swPower.WriteLine(strDT & "," & str)
                             Catch expp As Exception
 
                             End Try
                         End If
                     End If
                 End If
-                booltimerGetPower = 0
+                intGetPowerBusy = 0
             Catch ex As Exception
-                booltimerGetPower = 0
+                intGetPowerBusy = 0
                 If blnPlayTheBox Then
                     blnPlayTheBox = False
                     ErrorToSet()
@@ -399,7 +399,7 @@ Partial Public Class Form1
             btnSetUnit.Enabled = False 
             timerGetPower.Enabled = False 
             ' The log is closed with its timer, so no later tick is needed to keep its rows
-            If sswXML IsNot Nothing Then sswXML.Close()
+            If swPower IsNot Nothing Then swPower.Close()
             ' Both timers are stopped so no tick touches the port after it is closed below.
             timerProDatas.Enabled = False 
             blnJudge = False 

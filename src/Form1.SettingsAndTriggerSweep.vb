@@ -27,16 +27,16 @@ Partial Public Class Form1
 
             If strResult.Contains("Failed") Then
                 timerZero.Enabled = False
-                Dim strt As String = "" '中间变量
+                Dim strMessage As String = "" '中间变量
                 ' The meter reply is split at each ">" and the non-empty parts are shown one per
                 ' line.
-                Dim sssc() As String = strResult.Split(">"c)
-                For j As Integer = 0 To sssc.Length - 1
-                    If sssc(j) <> "" Then
-                        strt = strt & sssc(j) & vbCrLf
+                Dim strParts() As String = strResult.Split(">"c)
+                For j As Integer = 0 To strParts.Length - 1
+                    If strParts(j) <> "" Then
+                        strMessage = strMessage & strParts(j) & vbCrLf
                     End If
                 Next
-                MessageBox.Show("功率计清零失败：" & vbCrLf & strt)
+                MessageBox.Show("功率计清零失败：" & vbCrLf & strMessage)
                 btnZero1.Text = "Zero"
                 ActivationControl()
             End If
@@ -191,7 +191,7 @@ ReadWave:
 
     End Sub
 
-    Private Sub btn1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click    '修改脉冲
+    Private Sub btnSetPulse_Click(sender As System.Object, e As System.EventArgs) Handles btnSetPulse.Click    '修改脉冲
 
         If CboPulse.Text = "" Then
             Exit Sub
@@ -268,7 +268,7 @@ ReadWave:
 GetPower1:
             strtemp = SendAndReadAndWrite("meter:POW ?", 0, 5).Replace(vbCrLf, "").Replace(">", "") '强行加延时
             ' Readings and label values are converted to nW before comparing, and the difference
-            ' is scaled back to a unit by Hexadecimal.
+            ' is scaled back to a unit by nWToUnit.
             If strMinmaxstr = "mW" Then  '单位为mw的处理
                 strPM = AlltonW(strtemp)  '转换为nw
                 strMax = CStr(Double.Parse(AlltonW(PMMax.Text)))
@@ -277,12 +277,12 @@ GetPower1:
                 If Double.Parse(strPM) > Double.Parse(strMax) And strMax <> "0" And strMin <> "0" Then
                     strMax = strPM
                     PMMax.Text = strtemp
-                    TempPM.Text = Hexadecimal(Format(Double.Parse(strMax - strMin), "F4"))
+                    TempPM.Text = nWToUnit(Format(Double.Parse(strMax - strMin), "F4"))
 
                 ElseIf Double.Parse(strPM) < Double.Parse(strMin) And strMax <> "0" And strMin <> "0" Then
                     strMin = strPM
                     PMMin.Text = strtemp
-                    TempPM.Text = Hexadecimal(Format(Double.Parse(strMax - strMin), "F4"))
+                    TempPM.Text = nWToUnit(Format(Double.Parse(strMax - strMin), "F4"))
 
                 ElseIf strMax = "0" And strMin = "0" Then
                     PMMax.Text = strtemp
@@ -383,7 +383,7 @@ GetPower1:
         End If
         Return strNW
     End Function
-    Private Function Hexadecimal(num As String) As String  '换算单位  'function   功率换算nw  Decimal 
+    Private Function nWToUnit(num As String) As String  '换算单位  'function   功率换算nw  Decimal 
         Dim t As Integer = 0
         Dim f As Integer = 0
         Dim m As Integer = 0
@@ -457,7 +457,7 @@ GetPower1:
 
             Dim intdati As Integer = 0
             Dim intOutOffset As Integer
-            Dim kpx As Integer = 0
+            Dim intRecord As Integer = 0
             Dim strXaxips As String = ""
 
 
@@ -514,8 +514,8 @@ GetPower1:
                         ' offset of 23 gives Floor(23 / 5 - 1) = 3, so records 0 to 3 (bytes 0 to
                         ' 19) are read and the 3 trailing bytes wait for the next pass.
                         Dim intOffsetMax As Integer = Math.Floor(intOutOffset / 5 - 1)
-                        For kpx = intlast + 1 To intOffsetMax
-                            intdati = kpx Mod byteArray.Length
+                        For intRecord = intlast + 1 To intOffsetMax
+                            intdati = intRecord Mod byteArray.Length
                             byteTemp(0) = byteAll(intdati * 5)
                             byteTemp(1) = byteAll(intdati * 5 + 1)
                             byteTemp(2) = byteAll(intdati * 5 + 2)

@@ -355,8 +355,8 @@ Partial Public Class Form1
         End If
 
 
-        Dim StrPower, StrTime As Double
-        Dim lngPointIndex As Integer = 0
+        Dim dblPower, StrTime As Double
+        Dim intPointIndex As Integer = 0
         ' This mode command is sent before the start/stop check, so it goes out on both paths.
         SendAndReadAndWrite("METER:SCANMODE 2")
         ' Both language texts are checked, because the button label depends on intLanguage.
@@ -425,11 +425,11 @@ Partial Public Class Form1
 
 
             Else
-                If lngPointIndex = intPoints Then Exit Do
+                If intPointIndex = intPoints Then Exit Do
             End If
 
             byteAll = byteArray
-            Dim bytesCount, intLast, lngCounts As Integer
+            Dim bytesCount, intLast, intCounts As Integer
             bytesCount = rsPort.intOffset
             intLast = rsPort.intLastPlot
 
@@ -439,32 +439,32 @@ Partial Public Class Form1
                 ' Each record is 5 bytes, so this is the index of the last complete record. For
                 ' example, 23 bytes gives Int(4.6 - 1) = 3, meaning records 0 to 3 (bytes 0 to 19)
                 ' are ready.
-                lngCounts = Int(bytesCount / 5 - 1)
-                For i As Integer = intLast + 1 To lngCounts
+                intCounts = Int(bytesCount / 5 - 1)
+                For i As Integer = intLast + 1 To intCounts
                     ' Only the first 4 bytes of a record are read, as a single-precision float in
                     ' BitConverter's byte order. The fifth byte is skipped.
                     byteTemp(0) = byteAll(i * 5)
                     byteTemp(1) = byteAll(i * 5 + 1)
                     byteTemp(2) = byteAll(i * 5 + 2)
                     byteTemp(3) = byteAll(i * 5 + 3)
-                    StrPower = BitConverter.ToSingle(byteTemp, 0)
+                    dblPower = BitConverter.ToSingle(byteTemp, 0)
 
                     ' The arrays grow by one element per point. X is the 1-based point number, so
                     ' point index 0 is plotted at X = 1.
-                    ReDim Preserve dblXPoints(lngPointIndex)
-                    ReDim Preserve dblYPoints(lngPointIndex)
+                    ReDim Preserve dblXPoints(intPointIndex)
+                    ReDim Preserve dblYPoints(intPointIndex)
 
 
-                    dblXPoints(lngPointIndex) = lngPointIndex + 1
-                    dblYPoints(lngPointIndex) = StrPower
-                    myLine(0).AddPoint(dblXPoints(lngPointIndex), StrPower)
+                    dblXPoints(intPointIndex) = intPointIndex + 1
+                    dblYPoints(intPointIndex) = dblPower
+                    myLine(0).AddPoint(dblXPoints(intPointIndex), dblPower)
 
-                    lngPointIndex = lngPointIndex + 1
+                    intPointIndex = intPointIndex + 1
                 Next
                 ' Stores the last record plotted so the next pass starts after it.
                 ' SendAndReadAndWrite resets this to -1 when a scan starts, so the first pass
                 ' begins at record 0.
-                rsPort.intLastPlot = lngCounts
+                rsPort.intLastPlot = intCounts
             End If
         Loop
 
@@ -521,7 +521,7 @@ Partial Public Class Form1
 #Region "Save 1 data into txt or csv file"
     Sub SaveDatas(ByVal StrPart As String, ByVal dblXPoint() As Double, ByVal dblYPoint() As Double, Optional ByVal StrName As String = "")
 
-        Dim blnA As Boolean = True, strLine, strT As String
+        Dim blnA As Boolean = True, strSeparator, strT As String
         strT = ""
         If StrName = "Startup" Then
             strFData = strPathDataStartup & StrName & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
@@ -541,23 +541,23 @@ Partial Public Class Form1
         End If
         ' Opening and closing creates the file if it is missing. The StreamWriter below then
         ' overwrites its content.
-        fsXML = New System.IO.FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
-        fsXML.Close()
-        swXML = New System.IO.StreamWriter(strFData)
-        blnA = swXML.AutoFlush
+        fsData = New System.IO.FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
+        fsData.Close()
+        swData = New System.IO.StreamWriter(strFData)
+        blnA = swData.AutoFlush
         ' The separator follows the file extension. Names built above always end in ".csv", so a
         ' comma is used.
-        If strFData.Contains(".txt") Then strLine = vbTab Else If strFData.Contains(".csv") Then strLine = "," Else strLine = vbTab
+        If strFData.Contains(".txt") Then strSeparator = vbTab Else If strFData.Contains(".csv") Then strSeparator = "," Else strSeparator = vbTab
 
-        strT = "Points" & strLine & "Power(dBm)"
-        swXML.WriteLine(strT)
+        strT = "Points" & strSeparator & "Power(dBm)"
+        swData.WriteLine(strT)
         For counts As Integer = 0 To dblXPoint.Length - 1
             ' Y is written with three decimals; for example, -12.34567 becomes -12.346. The loop
             ' runs over the X array, so the Y array must be at least as long.
-            strT = dblXPoint(counts) & strLine & Format(dblYPoint(counts), "F3")
-            swXML.WriteLine(strT)
+            strT = dblXPoint(counts) & strSeparator & Format(dblYPoint(counts), "F3")
+            swData.WriteLine(strT)
         Next
-        swXML.Close()
+        swData.Close()
         strT = ""
     End Sub
 
@@ -579,20 +579,20 @@ Partial Public Class Form1
         If (Not Directory.Exists(strPathDataTrigger)) Then
             Directory.CreateDirectory(strPathDataTrigger)
         End If
-        fsXML = New System.IO.FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
-        fsXML.Close()
-        swXML = New System.IO.StreamWriter(strFData)
-        blnA = swXML.AutoFlush
+        fsData = New System.IO.FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
+        fsData.Close()
+        swData = New System.IO.StreamWriter(strFData)
+        blnA = swData.AutoFlush
 
 
         strT = "Points" & vbTab & "Power(dBm)"
-        swXML.WriteLine(strT)
+        swData.WriteLine(strT)
         For counts As Integer = 0 To dblXPoint.Length - 1
             ' Columns are tab-separated here, even though the file name ends in ".csv".
             strT = dblXPoint(counts) & vbTab & Format(dblYPoint(counts), "F3")
-            swXML.WriteLine(strT)
+            swData.WriteLine(strT)
         Next
-        swXML.Close()
+        swData.Close()
         strT = ""
     End Sub
 
@@ -630,7 +630,7 @@ Partial Public Class Form1
             btnSweep.Text = "开始扫描"
             chkRepeate.Checked = False
             ' No tick comes after closing to write out the repeated-reading log
-            If sswXML IsNot Nothing Then sswXML.Close()
+            If swPower IsNot Nothing Then swPower.Close()
         Catch ex As Exception
             If intLanguage = 0 Then
                 MessageBox.Show(ex.ToString & vbNewLine & ex.Message, "Error")

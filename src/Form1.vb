@@ -23,7 +23,7 @@ Partial Public Class Form1
     Friend WithEvents btnScope2 As System.Windows.Forms.Button
     Friend WithEvents btnScope3 As System.Windows.Forms.Button
     Friend WithEvents btnModeChange As System.Windows.Forms.Button
-    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSaveLog As System.Windows.Forms.CheckBox
     Friend WithEvents Zedgraphcontrol1 As ZedGraph.ZedGraphControl
     ''' <summary>
     ''' This timer also runs on the UI thread, so chart redraws are queued with the other timers'
@@ -36,7 +36,7 @@ Partial Public Class Form1
     Friend WithEvents RBStep As System.Windows.Forms.RadioButton
     Friend WithEvents RBstart_Stop As System.Windows.Forms.RadioButton
     Friend WithEvents Label9 As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnSetPulse As System.Windows.Forms.Button
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents CboPulse As System.Windows.Forms.ComboBox
 

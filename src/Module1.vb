@@ -19,7 +19,7 @@ Module Module1
     Public blnSave1 As Boolean = False
     Public blnSave2 As Boolean = False
     Public intRepeate As Integer = 0
-    Public booltimerGetPower As Integer = 0           '0 free, 1 a tick is reading
+    Public intGetPowerBusy As Integer = 0             '0 free, 1 a tick is reading
     Public intPnlCommand As Integer = 0
     Public intPath As Integer = 1
     Public intNOne(1) As Integer
@@ -55,10 +55,10 @@ Module Module1
     Public strPathDataTrigger As String = ""
     Public strPathDataPower As String = ""
     Public strFData As String = ""
-    Public fsXML As FileStream
-    Public swXML As StreamWriter
-    Public sfsXML As FileStream
-    Public sswXML As StreamWriter
+    Public fsData As FileStream
+    Public swData As StreamWriter
+    Public fsPower As FileStream
+    Public swPower As StreamWriter
 
     Public rsPort As New clsRsPort
 

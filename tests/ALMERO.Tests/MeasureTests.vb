@@ -28,7 +28,7 @@ Public Class MeasureTests
     <Fact>
     Public Sub RepeatedReadingFollowsTheLightAndLogsUntilUnchecked()
         frm.chkRepeate.Checked = True
-        frm.CheckBox1.Checked = True
+        frm.chkSaveLog.Checked = True
         frm.btnReadPower.PerformClick()
         Assert.False(frm.btnReadPower.Enabled)
         Assert.True(WaitFor(Function() frm.TempPM.Text = "-30.000dBm", 2000))
@@ -101,7 +101,7 @@ Public Class MeasureTests
             frm.cboUnit.Text = "W"
             frm.btnSetUnit.PerformClick()
             frm.CboPulse.Text = "1"
-            frm.Button1.PerformClick()
+            frm.btnSetPulse.PerformClick()
             Assert.Equal({"|Modify success！", "|Modify success！"}, box.Boxes)
         End Using
         Assert.True(Sent("SYS:PULSELEVEL 1"))
