@@ -47,7 +47,6 @@ Partial Public Class Form1
             btnMerge.Enabled = False '除最大最小值打开以外 其他都屏蔽
             chkGearSweep_CheckedChanged(sender, e)
             Lab3.Text = "P1"
-            Lab3.Text = "P1"
 
             grbPMMAXMIN.Visible = False
             TempPM.Location = New Point(6, 94)
@@ -93,9 +92,7 @@ Partial Public Class Form1
             End If
             btnLanguage_Click(sender, e)
             btnConnect.Text = "Connect"
-            If blnOK = True Then
-            Else
-                Dim args1 As Object = New Object, args2 As New EventArgs
+            If Not blnOK Then
                 ' With no ports listed, the box stays empty and startup goes on.
                 If strComPort = "None" Or strComPort = "" Then
                     If cboComPort.Items.Count > 0 Then cboComPort.SelectedIndex = 0
@@ -103,7 +100,7 @@ Partial Public Class Form1
                     cboComPort.Text = strComPort
                 End If
                 If Not (strComPort = "None") And Not (strComPort = "") Then
-                    btnConnect_Click(args1, args2)
+                    btnConnect_Click(sender, e)
                 End If
             End If
             ' Set only after the startup auto-connect, so OpenPort shows no failure boxes when a
@@ -180,8 +177,6 @@ Partial Public Class Form1
                     btnZero1.Enabled = True
 
                     grbMode.Enabled = True
-                Else
-
                 End If
             Else
 
@@ -216,9 +211,7 @@ Partial Public Class Form1
                     cboBaudRate.Text = "115200"
                 End If
                 rsPort.SetPort(cboComPort.Text, CInt(cboBaudRate.Text))
-                If rsPort.OpenPort = True Then
-
-                Else
+                If Not rsPort.OpenPort Then
                     If blnOpen Then
                         If intLanguage = 0 Then
                             MessageBox.Show(rsPort.strPortName & " open failed.  It may be used.  Please check then try again!", "Prompt")

@@ -9,8 +9,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub btnSetGear3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnScope4.Click
 
-        If SendAndReadAndWrite("METER:POW1:RANGE #".Replace("#", "3"), 0, 5) <> "" Then
-        End If
+        SendAndReadAndWrite("METER:POW1:RANGE #".Replace("#", "3"), 0, 5)
 
         btnScope1.ForeColor = Color.Black
         btnScope2.ForeColor = Color.Black
@@ -19,17 +18,9 @@ Partial Public Class Form1
         ' Captions are compared in both languages, so the caption strings set elsewhere must match
         ' these exactly.
         If btnModeChange.Text = "触发" Or btnModeChange.Text = "Trig" Then
-            If btnScope1.Text = "范围4" Or btnScope1.Text = "Scope4" Then
-                btnSweepOut_Click(sender, e)
-            Else
-                btnSweepOut_Click(sender, e)
-            End If
+            btnSweepOut_Click(sender, e)
         Else
-            If btnScope1.Text = "范围4" Or btnScope1.Text = "Scope4" Then
-                btnSweep_Click(sender, e)
-            Else
-                btnSweep_Click(sender, e)
-            End If
+            btnSweep_Click(sender, e)
         End If
     End Sub
 
@@ -85,7 +76,7 @@ Partial Public Class Form1
         If chkGearSweep.Checked Then
             ' Manual range buttons are enabled only after auto-range is sent as 0. Unchecking
             ' sends 1 and disables them.
-            SendAndReadAndWrite("METER:POW1:RANGE:AUTO #".Replace("#", CStr(0)), 0, 5)
+            SendAndReadAndWrite("METER:POW1:RANGE:AUTO #".Replace("#", "0"), 0, 5)
 
             btnScope1.Enabled = True
             btnScope2.Enabled = True
@@ -94,7 +85,7 @@ Partial Public Class Form1
             btnModeChange.Enabled = True
 
         Else
-            SendAndReadAndWrite("METER:POW1:RANGE:AUTO #".Replace("#", CStr(1)), 0, 5)
+            SendAndReadAndWrite("METER:POW1:RANGE:AUTO #".Replace("#", "1"), 0, 5)
 
             btnScope1.Enabled = False
             btnScope2.Enabled = False

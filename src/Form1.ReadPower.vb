@@ -129,9 +129,8 @@ Partial Public Class Form1
                 End If
                 If chkSaveLog.Checked Then
                     Try
-                        Dim blnA As Boolean = True, strA As String = "", str As String = ""
                         ' "HH" is the 24-hour clock hour, so morning and afternoon runs differ.
-                        strFData = strPathDataPower & str & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
+                        strFData = strPathDataPower & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
                         If Not Directory.Exists(strPathDatas) Then
                             Directory.CreateDirectory(strPathDatas)
                         End If
@@ -146,13 +145,10 @@ Partial Public Class Form1
                         ' opened on the path then overwrites it from the start.
                         fsPower = New FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
                         fsPower.Close()
+                        ' Lines stay buffered in the writer until it is closed on the tick after
+                        ' repeat mode is switched off, or by ErrorToSet or closing the form.
                         swPower = New StreamWriter(strFData)
-                        ' AutoFlush is only read here, not set. Lines stay buffered in the writer
-                        ' until it is closed on the tick after repeat mode is switched off, or by
-                        ' ErrorToSet or closing the form.
-                        blnA = swPower.AutoFlush
-                        strA = "Time,Power(dBm)"
-                        swPower.WriteLine(strA)
+                        swPower.WriteLine("Time,Power(dBm)")
 
                     Catch ex As Exception
 
@@ -227,7 +223,6 @@ Partial Public Class Form1
         If intGetPowerBusy = 0 Then
             intGetPowerBusy = 1
             Try
-                Dim str As String = ""
                 Dim dt As Date
                 ' When repeat mode is switched off, this is where polling actually ends: the next
                 ' tick restores the controls, closes the log and stops the timer.
@@ -245,7 +240,6 @@ Partial Public Class Form1
                 Else
 
                     strPowerAll = SendAndReadAndWrite("meter:POW ?", 0, 5).Replace(vbCrLf, "").Replace(">", "")
-                    str = strPowerAll
                     dt = Now
                     TempPM.Text = strPowerAll
 
@@ -258,7 +252,7 @@ Partial Public Class Form1
                         Dim strDT As String = dt & "." & dt.Millisecond.ToString("000")
                         If chkSaveLog.Checked Then
                             Try
-                                swPower.WriteLine(strDT & "," & str)
+                                swPower.WriteLine(strDT & "," & strPowerAll)
                             Catch expp As Exception
 
                             End Try
@@ -376,12 +370,7 @@ Partial Public Class Form1
             btAS(1) = src(k * 4 + 1)
             btAS(2) = src(k * 4 + 2)
             btAS(3) = src(k * 4 + 3)
-            If intPath = 1 Then
-            End If
-            If intPath = 2 Then
-            End If
-            Dim d2 As Double = BitConverter.ToSingle(btAS, 0)
-            d1 = d2
+            d1 = BitConverter.ToSingle(btAS, 0)
         End If
         Return d1
     End Function
@@ -406,8 +395,6 @@ Partial Public Class Form1
             ' The port is closed only if it is open, so the reset also works after a failed
             ' connection.
             If rsPort.IsOpenPort() Then
-                If blnScanningSign Then 
-                End If
                 rsPort.ClosePort() 
             End If
             intTsslCount = 1
@@ -459,14 +446,12 @@ Partial Public Class Form1
     'Zero 1PM
     Private Sub btnZero1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZero1.Click
         Dim btn As Windows.Forms.Button
-        Dim str As String = ""
         Dim i As Integer = 1
         Try
             btn = sender
-            str = btn.Name
             ' The first digit in the button name is the head number, so btnZero1 gives 1. A name
             ' with no digit throws, and the error is handled below.
-            i = CInt(System.Text.RegularExpressions.Regex.Match(str, "\d").Value)
+            i = CInt(System.Text.RegularExpressions.Regex.Match(btn.Name, "\d").Value)
             intZero = i
             If intLanguage = 0 Then
                 ' Zeroing is done only after the user confirms that no light reaches the head.
@@ -476,7 +461,7 @@ Partial Public Class Form1
                 If MessageBox.Show("请确认光探头" & i & "无光线进入！", "提示", MessageBoxButtons.OKCancel) <> Windows.Forms.DialogResult.OK Then Exit Sub
             End If
             ShieldControl()
-            SendAndReadAndWrite("METER:POW1:ZERO".Replace("#", intZero), 1, 5)
+            SendAndReadAndWrite("METER:POW1:ZERO", 1, 5)
             itN = 1
             dStart = Now
             timerZero.Enabled = True

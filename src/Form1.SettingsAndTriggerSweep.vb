@@ -121,11 +121,9 @@ Partial Public Class Form1
                     End If
                 Else
 
-                    If SendAndReadAndWrite("METER: POW1:WAVE #".Replace("#", dblWave), 0, 5) <> "" Then
-                    End If
+                    SendAndReadAndWrite("METER: POW1:WAVE #".Replace("#", dblWave), 0, 5)
                 End If
 ReadWave:
-                wave = ""
                 ' Up to six reads, 100 ms apart; the first reply that parses wins. If none parses,
                 ' dblWave keeps its previous value.
                 For i As Integer = 0 To 5
@@ -167,9 +165,7 @@ ReadWave:
         If cboUnit.Text = "" Then
             Exit Sub
         Else
-            If SendAndReadAndWrite("METER:POW1:UNIT #".Replace("#", cboUnit.Text), 0, 5) <> "" Then
-
-            End If
+            SendAndReadAndWrite("METER:POW1:UNIT #".Replace("#", cboUnit.Text), 0, 5)
             Dim strCheck As String = SendAndReadAndWrite("METER:POW1:UNIT ?", 0, 5).Replace(vbCrLf, "").Replace(">", "")
             If strCheck <> "" Then
                 Try
@@ -264,7 +260,6 @@ ReadWave:
             ' The unit is read once before the polling loop; a unit change while the loop runs is
             ' not picked up.
             strMinmaxstr = SendAndReadAndWrite("METER:POW1:UNIT ?", 0, 5).Replace(vbCrLf, "").Replace(">", "")
-            GoTo GetPower1
 GetPower1:
             strtemp = SendAndReadAndWrite("meter:POW ?", 0, 5).Replace(vbCrLf, "").Replace(">", "") '强行加延时
             ' Readings and label values are converted to nW before comparing, and the difference
@@ -387,8 +382,6 @@ GetPower1:
         Dim t As Integer = 0
         Dim f As Integer = 0
         Dim m As Integer = 0
-        Dim p As Integer = 0
-        Dim strHex As String = ""
         ' Scales an nW value by 1000 per step until it lies above 0.001 and below 1000; the
         ' 100-pass cap bounds the loop. 2500000 gives f = 2 and "2.500mW", 0.0005 gives m = 1 and
         ' "0.500pW", and 0.5 stays "0.500nW".
@@ -432,8 +425,7 @@ GetPower1:
 
         End If
 
-        strHex = num '所的结果
-        Return strHex
+        Return num '所的结果
     End Function
 
     Private Sub btnSweepOut_Click(sender As System.Object, e As System.EventArgs) Handles btnSweepOut.Click   '平移 +5   '关键！！！
@@ -458,7 +450,6 @@ GetPower1:
             Dim intdati As Integer = 0
             Dim intOutOffset As Integer
             Dim intRecord As Integer = 0
-            Dim strXaxips As String = ""
 
 
             If btnSweepOut.Text = "停止扫描" Or btnSweepOut.Text = "Stop Sweep" Then

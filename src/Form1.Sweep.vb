@@ -163,9 +163,7 @@ Partial Public Class Form1
 
                 ' The value is written first and then queried back, so the box shows what the
                 ' meter reports, not what was typed.
-                If SendAndReadAndWrite("meter:AVE #".Replace("#", strAvg)) <> "" Then
-
-                End If
+                SendAndReadAndWrite("meter:AVE #".Replace("#", strAvg))
                 ' Removes the line break and the ">" that replies carry.
                 strAvg = SendAndReadAndWrite("meter:AVE ?").Replace(vbNewLine, "").Replace(">", "")
                 txtAvg.Text = strAvg
@@ -190,9 +188,7 @@ Partial Public Class Form1
             If (e.KeyCode = Keys.Return) Then
                 ShieldControl()
                 strPoint = txtPoint.Text
-                If SendAndReadAndWrite("METER:SCAN POINT #".Replace("#", strPoint)) <> "" Then
-
-                End If
+                SendAndReadAndWrite("METER:SCAN POINT #".Replace("#", strPoint))
                 strPoint = SendAndReadAndWrite("METER:SCAN POINT ?").Replace(vbNewLine, "").Replace(">", "")
                 txtPoint.Text = strPoint
                 txtPoint.ForeColor = Color.Blue
@@ -251,7 +247,6 @@ Partial Public Class Form1
 
             txtMode1AVG.Enabled = False
             txtMode2AVG.Enabled = False
-            txtPoint.Enabled = False
             btnOpenFile.Enabled = False
             grbMode.Enabled = False
 
@@ -262,7 +257,6 @@ Partial Public Class Form1
             RESETMINMAX.Enabled = False
             cboUnit.Enabled = False
             btnSetUnit.Enabled = False
-            btnOpenFile.Enabled = False
         Catch ex As Exception
             If blnPlayTheBox = True Then
                 blnPlayTheBox = False
@@ -311,15 +305,11 @@ Partial Public Class Form1
             btnLanguage.Enabled = True
             GrbGear.Enabled = True
             chkSave2.Enabled = True
-            pnlData.Enabled = True
             btnSave1.Enabled = True
             btnSave2.Enabled = True
             txtMode1AVG.Enabled = True
             txtMode2AVG.Enabled = True
-            txtPoint.Enabled = True
             btnOpenFile.Enabled = True
-            grbFrom2.Enabled = True
-
             grbFrom2.Enabled = True
 
             btnRef.Enabled = True
@@ -329,7 +319,6 @@ Partial Public Class Form1
             RESETMINMAX.Enabled = True
             cboUnit.Enabled = True
             btnSetUnit.Enabled = True
-            btnOpenFile.Enabled = True
         Catch ex As Exception
             If blnPlayTheBox = True Then
                 blnPlayTheBox = False
@@ -355,7 +344,7 @@ Partial Public Class Form1
         End If
 
 
-        Dim dblPower, StrTime As Double
+        Dim dblPower As Double
         Dim intPointIndex As Integer = 0
         ' This mode command is sent before the start/stop check, so it goes out on both paths.
         SendAndReadAndWrite("METER:SCANMODE 2")
@@ -421,12 +410,7 @@ Partial Public Class Form1
         ' the form resets the text for the same reason.
         Do While (btnSweep.Text = "停止扫描" Or btnSweep.Text = "Stop Sweep")
             ' In mode 6 there is no point-count exit, so the loop runs until the sweep is stopped.
-            If CB6.Checked = True Then
-
-
-            Else
-                If intPointIndex = intPoints Then Exit Do
-            End If
+            If Not CB6.Checked AndAlso intPointIndex = intPoints Then Exit Do
 
             byteAll = byteArray
             Dim bytesCount, intLast, intCounts As Integer
@@ -521,8 +505,7 @@ Partial Public Class Form1
 #Region "Save 1 data into txt or csv file"
     Sub SaveDatas(ByVal StrPart As String, ByVal dblXPoint() As Double, ByVal dblYPoint() As Double, Optional ByVal StrName As String = "")
 
-        Dim blnA As Boolean = True, strSeparator, strT As String
-        strT = ""
+        Dim strSeparator As String
         If StrName = "Startup" Then
             strFData = strPathDataStartup & StrName & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
         Else
@@ -544,29 +527,23 @@ Partial Public Class Form1
         fsData = New System.IO.FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
         fsData.Close()
         swData = New System.IO.StreamWriter(strFData)
-        blnA = swData.AutoFlush
         ' The separator follows the file extension. Names built above always end in ".csv", so a
         ' comma is used.
         If strFData.Contains(".txt") Then strSeparator = vbTab Else If strFData.Contains(".csv") Then strSeparator = "," Else strSeparator = vbTab
 
-        strT = "Points" & strSeparator & "Power(dBm)"
-        swData.WriteLine(strT)
+        swData.WriteLine("Points" & strSeparator & "Power(dBm)")
         For counts As Integer = 0 To dblXPoint.Length - 1
             ' Y is written with three decimals; for example, -12.34567 becomes -12.346. The loop
             ' runs over the X array, so the Y array must be at least as long.
-            strT = dblXPoint(counts) & strSeparator & Format(dblYPoint(counts), "F3")
-            swData.WriteLine(strT)
+            swData.WriteLine(dblXPoint(counts) & strSeparator & Format(dblYPoint(counts), "F3"))
         Next
         swData.Close()
-        strT = ""
     End Sub
 
 #End Region
 
 #Region "Save power data into csv file"
     Sub SavePowers(ByVal StrPart As String, ByVal dblXPoint() As Double, ByVal dblYPoint() As Double, Optional ByVal StrName As String = "")
-        Dim blnA As Boolean = True, strT As String
-        strT = ""
         strFData = strPathDataPower & StrName & "-" & Now.ToString("yyyy-MM-dd-HH.mm.ss") & ".csv"
         myPane.Title.Text = strFData
 
@@ -582,18 +559,12 @@ Partial Public Class Form1
         fsData = New System.IO.FileStream(strFData, FileMode.OpenOrCreate, FileAccess.Write, FileShare.ReadWrite)
         fsData.Close()
         swData = New System.IO.StreamWriter(strFData)
-        blnA = swData.AutoFlush
-
-
-        strT = "Points" & vbTab & "Power(dBm)"
-        swData.WriteLine(strT)
+        swData.WriteLine("Points" & vbTab & "Power(dBm)")
         For counts As Integer = 0 To dblXPoint.Length - 1
             ' Columns are tab-separated here, even though the file name ends in ".csv".
-            strT = dblXPoint(counts) & vbTab & Format(dblYPoint(counts), "F3")
-            swData.WriteLine(strT)
+            swData.WriteLine(dblXPoint(counts) & vbTab & Format(dblYPoint(counts), "F3"))
         Next
         swData.Close()
-        strT = ""
     End Sub
 
 #End Region
