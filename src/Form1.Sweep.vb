@@ -2,7 +2,7 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "DOTNET清空zedgragh的曲线"
+#Region "DOTNET清空ZedGraph的曲线"
 
     Private Sub ClearAndCreateScopeZed(ByVal sco As ZedGraph.ZedGraphControl, ByVal title As String, ByVal XText As String, ByVal XMin As Double, ByVal XMax As Double, ByVal YText As String, ByVal YMin As Double, ByVal YMax As Double, ByVal ChannelsSum As Integer, Optional ByVal blnS As Boolean = True)  '设置图表的函数
 
